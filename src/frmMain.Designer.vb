@@ -642,6 +642,7 @@ Partial Class frmMain
         Me.txtPacket.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPacket.Name = "txtPacket"
         Me.txtPacket.Size = New System.Drawing.Size(250, 25)
+        Me.txtPacket.TextBox.MinimumSize = Me.txtPacket.Size 'Mono sizes a ToolStripTextBox to its text
         Me.txtPacket.ToolTipText = "bytes to send all in once. Press return to send"
         '
         'btnSendASC

@@ -220,7 +220,12 @@ Public Class frmMain
         SerialPort.WriteTimeout = -1
         SerialPort.ReadBufferSize = 4096
         SerialPort.WriteBufferSize = 2048
-        SerialPort.ReceivedBytesThreshold = 1
+        ' Mono does not implement ReceivedBytesThreshold; the receive loop polls BytesToRead anyway.
+        Try
+            SerialPort.ReceivedBytesThreshold = 1
+        Catch ex As NotImplementedException
+
+        End Try
         SerialPort.Parity = MySettings.parity
         SerialPort.DataBits = MySettings.databits
         SerialPort.StopBits = MySettings.stopbits
@@ -272,7 +277,13 @@ Public Class frmMain
     Private Sub bgDataReceive_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgDataReceive.DoWork
 
         While rxContinue
-            Dim toRead As Integer = SerialPort.BytesToRead
+            Dim toRead As Integer = 0
+            ' A device that went away fails here first, so this counts as a receive error too.
+            Try
+                toRead = SerialPort.BytesToRead
+            Catch ex As Exception
+                rxError = True
+            End Try
             ' VB array bounds are inclusive, so this holds toRead + 1 bytes. The extra slot stays
             ' 0 and the zero test below skips it. With nothing waiting, toRead is 0 and the single
             ' zero slot is skipped too.

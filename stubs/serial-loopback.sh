@@ -8,9 +8,10 @@
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
 port=${ZT_PORT:-/dev/ttyUSB0}
-if [ "$1" = stop ]; then
+if [ "${1:-}" = stop ]; then
     pkill -f "socat PTY,link=$port," || true
-    exit 0
+    for _ in $(seq 50); do [ -e "$port" ] || exit 0; sleep 0.1; done
+    exit 1
 fi
 mkdir -p "$here/build"
 if [ ! -f "$here/build/modemlines.so" ] || [ "$here/modemlines.c" -nt "$here/build/modemlines.so" ]; then

@@ -527,13 +527,16 @@ Public Class frmMain
     End Sub
 
     Private Sub SaveSettings(Optional fileName As String = lastSettingsFile)
-        ' Port name, baud rate, buffers and timeouts are read from SerialPort, so they hold the
-        ' values of the last Connect or LoadSettings. The COM Settings menus keep MySettings current
-        ' themselves, so their choices are saved as shown.
+        ' Port fields are read from SerialPort, so they hold the values of the last Connect or
+        ' LoadSettings. Menu choices made since then are not saved.
         MySettings.baudrate = SerialPort.BaudRate
         MySettings.comport = SerialPort.PortName
+        MySettings.databits = SerialPort.DataBits
+        MySettings.handshake = SerialPort.Handshake
+        MySettings.parity = SerialPort.Parity
         MySettings.readbuffersize = SerialPort.ReadBufferSize
         MySettings.readtimeout = SerialPort.ReadTimeout
+        MySettings.stopbits = SerialPort.StopBits
         MySettings.writebuffersize = SerialPort.WriteBufferSize
         MySettings.writetimeout = SerialPort.WriteTimeout
 

@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Stand-in for a serial device: a loopback port that sends back every byte written to it.
 # socat makes a pseudo-terminal and links it as ZT_PORT (default /dev/ttyUSB0), where Mono lists
-# serial ports. It also builds stubs/build/modemlines.so, the LD_PRELOAD library that lets Mono
+# serial ports. It also builds stubs/build/ptyserial.so, the LD_PRELOAD library that lets Mono
 # open a pseudo-terminal; run the program with LD_PRELOAD set to it.
 #   bash stubs/serial-loopback.sh        start the device in the background (it stays up)
 #   bash stubs/serial-loopback.sh stop   take it away again
@@ -14,8 +14,8 @@ if [ "${1:-}" = stop ]; then
     exit 1
 fi
 mkdir -p "$here/build"
-if [ ! -f "$here/build/modemlines.so" ] || [ "$here/modemlines.c" -nt "$here/build/modemlines.so" ]; then
-    gcc -shared -fPIC -O2 -o "$here/build/modemlines.so" "$here/modemlines.c" -ldl
+if [ ! -f "$here/build/ptyserial.so" ] || [ "$here/ptyserial.c" -nt "$here/build/ptyserial.so" ]; then
+    gcc -shared -fPIC -O2 -o "$here/build/ptyserial.so" "$here/ptyserial.c" -ldl
 fi
 pgrep -f "socat PTY,link=$port," >/dev/null && exit 0
 setsid socat "PTY,link=$port,raw,echo=0" EXEC:cat </dev/null >/dev/null 2>&1 &

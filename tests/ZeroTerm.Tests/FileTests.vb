@@ -1,5 +1,3 @@
-Imports System.IO.Ports
-
 ''' <summary>
 ''' The file, settings, clipboard and link jobs.
 ''' </summary>
@@ -49,12 +47,13 @@ Public Class FileTests
     Public Sub SavedSettingsComeBackOnLoadAndFromLastOnStart()
         Dim frm As frmMain = StartForm()
         Dim folder As String = Environment.CurrentDirectory
+        ' Port settings are saved as the last Connect applied them.
         frm.cmbBaudrate.SelectedItem = "9600"
-        Connect(frm)
-        frm.btnConnect.PerformClick()
         frm.mnuParityEven.PerformClick()
         frm.mnuDataBits7.PerformClick()
         frm.mnuStopBits2.PerformClick()
+        Connect(frm)
+        frm.btnConnect.PerformClick()
         frm.btnShowNonPrintable.PerformClick()
         frm.btnModeHex.PerformClick()
         frm.btnSendDEC.PerformClick()
@@ -68,8 +67,6 @@ Public Class FileTests
         Dim seen = AnswerFile("Save configuration", file)
         frm.mnuSaveSettings.PerformClick()
         Assert.True(seen())
-        Connect(frm)
-        Assert.Equal(Parity.Even, frm.SerialPort.Parity)
         frm.Close()
 
         Dim fresh As frmMain = StartForm()

@@ -491,7 +491,7 @@ Public Class frmMain
                 ElseIf MySettings.visualization = "HEX" Then
                     rtfTerminal.AppendText(Byte2HEX(s))
                 ElseIf MySettings.visualization = "DEC" Then
-                    rtfTerminal.AppendText(s.ToString("D3"))
+                    rtfTerminal.AppendText(s.ToString("D3") & MySettings.HexDecSpacer)
                 End If
 
                 rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalForeColor)

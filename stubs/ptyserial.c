@@ -1,18 +1,19 @@
 /* Stand-in for a serial port's modem lines and line settings, for the stand-in loopback device
  * (serial-loopback.sh), loaded with LD_PRELOAD. A pseudo-terminal has no modem lines: Mono sets
  * DTR and RTS through TIOCMGET/TIOCMSET, which it refuses with ENOTTY, so where the real ioctl
- * fails that way this keeps the lines in a variable and answers as a real port would. It also
- * drops parity and data bits, which Mono reads back after setting them and then refuses to open,
- * so tcgetattr gives back the c_cflag last set on that descriptor, as a real port keeps it. */
+ * fails that way this keeps the lines in a variable and answers as a real port would. A
+ * pseudo-terminal also drops parity and data-bit settings, and glibc's tcsetattr, which reads
+ * them back, then fails with EINVAL; for a pseudo-terminal that failure is taken as success. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <errno.h>
 #include <stdarg.h>
 #include <sys/ioctl.h>
+#include <string.h>
 #include <termios.h>
+#include <unistd.h>
 
 static int lines;
-static tcflag_t cflags[1024];
 
 int ioctl(int fd, unsigned long request, ...)
 {
@@ -41,18 +42,8 @@ int tcsetattr(int fd, int actions, const struct termios *settings)
     if (!real_tcsetattr)
         real_tcsetattr = (int (*)(int, int, const struct termios *))dlsym(RTLD_NEXT, "tcsetattr");
     int result = real_tcsetattr(fd, actions, settings);
-    if (result == 0 && fd >= 0 && fd < 1024)
-        cflags[fd] = settings->c_cflag;
-    return result;
-}
-
-int tcgetattr(int fd, struct termios *settings)
-{
-    static int (*real_tcgetattr)(int, struct termios *);
-    if (!real_tcgetattr)
-        real_tcgetattr = (int (*)(int, struct termios *))dlsym(RTLD_NEXT, "tcgetattr");
-    int result = real_tcgetattr(fd, settings);
-    if (result == 0 && fd >= 0 && fd < 1024 && cflags[fd])
-        settings->c_cflag = cflags[fd];
+    const char *name = ttyname(fd);
+    if (result == -1 && errno == EINVAL && name && strncmp(name, "/dev/pts/", 9) == 0)
+        return 0;
     return result;
 }

@@ -19,6 +19,7 @@ Public Class PortTests
         Assert.False(frm.SerialPort.IsOpen)
         Assert.True(frm.cmbComPort.Enabled And frm.cmbBaudrate.Enabled And frm.mnuComSettings.Enabled And frm.btnRefresh.Enabled)
         Assert.Equal("Connect", frm.btnConnect.Text)
+        Pump()
 
         Connect(frm)
         TypeText(frm.rtfTerminal, "Hi")

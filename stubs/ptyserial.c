@@ -42,8 +42,11 @@ int tcsetattr(int fd, int actions, const struct termios *settings)
     if (!real_tcsetattr)
         real_tcsetattr = (int (*)(int, int, const struct termios *))dlsym(RTLD_NEXT, "tcsetattr");
     int result = real_tcsetattr(fd, actions, settings);
-    const char *name = ttyname(fd);
-    if (result == -1 && errno == EINVAL && name && strncmp(name, "/dev/pts/", 9) == 0)
-        return 0;
+    if (result == -1 && errno == EINVAL) {
+        const char *name = ttyname(fd);
+        errno = EINVAL;
+        if (name && strncmp(name, "/dev/pts/", 9) == 0)
+            return 0;
+    }
     return result;
 }

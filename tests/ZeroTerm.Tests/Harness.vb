@@ -10,12 +10,20 @@ Module Harness
     Public ReadOnly PortName As String = If(Environment.GetEnvironmentVariable("ZT_PORT"), "/dev/ttyUSB0")
 
     ''' <summary>
-    ''' Shows a new frmMain with the working folder set to a new empty one, so last.zt starts absent.
+    ''' Makes a new empty folder the working folder, so last.zt starts absent, and returns it.
     ''' </summary>
-    Function StartForm(Optional folder As String = Nothing) As frmMain
-        If folder Is Nothing Then folder = IO.Path.Combine(IO.Path.GetTempPath(), "zt" & Guid.NewGuid().ToString("N"))
+    Function EnterNewFolder() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "zt" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Shows a new frmMain in the given working folder, or in a new empty one.
+    ''' </summary>
+    Function StartForm(Optional folder As String = Nothing) As frmMain
+        If folder Is Nothing Then EnterNewFolder() Else Environment.CurrentDirectory = folder
         Dim frm As New frmMain()
         frm.Show()
         Pump()
@@ -32,10 +40,10 @@ Module Harness
     End Sub
 
     ''' <summary>
-    ''' Processes the form's messages until cond holds, or for the given time with no cond.
+    ''' Processes the form's messages until cond holds (5 s at most), or for 200 ms with no cond.
     ''' </summary>
-    Function Pump(Optional cond As Func(Of Boolean) = Nothing, Optional milliseconds As Integer = 200) As Boolean
-        Dim until As Date = Now.AddMilliseconds(If(cond Is Nothing, milliseconds, 5000))
+    Function Pump(Optional cond As Func(Of Boolean) = Nothing) As Boolean
+        Dim until As Date = Now.AddMilliseconds(If(cond Is Nothing, 200, 5000))
         Do
             Application.DoEvents()
             If cond IsNot Nothing AndAlso cond() Then Return True

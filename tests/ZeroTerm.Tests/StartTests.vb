@@ -5,9 +5,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub MainShowsProductNameVersionAndCopyrightAndExitLeavesSettings()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "zt" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        Environment.CurrentDirectory = folder
+        Dim folder As String = EnterNewFolder()
         Dim program As New Threading.Thread(Sub() Global.ZeroTerm.My.MyApplication.Main(New String() {}))
         program.Start()
         Dim frm As frmMain = Nothing

@@ -336,7 +336,8 @@ Public Class frmMain
                             ' with WrapAfter 40 a newline follows every 40th nonzero byte, whether
                             ' the byte shows as 1 char in ASCII or 3 digits plus spacer in DEC.
                             If MySettings.Wrap Then
-                                BytesToWrap += 1
+                                ' Purge and the mode and wrap handlers reset the count on the UI thread.
+                                Threading.Interlocked.Increment(BytesToWrap)
                                 If BytesToWrap >= MySettings.WrapAfter Then
                                     BytesToWrap = 0
                                     StringAppend &= vbNewLine
@@ -422,6 +423,8 @@ Public Class frmMain
         If MySettings.DisconnectOnRXError Then
             Disconnect()
         End If
+        ' The error is shown once; the receive loop goes on with its next read.
+        rxError = False
     End Sub
 
     Private Sub SerialCriticalError()

@@ -64,13 +64,15 @@ Public Class settings
     ''' Nothing.
     ''' </summary>
     Public Function Load(ByVal File As String)
+        Dim fs As System.IO.FileStream = Nothing
         Try
-            Dim fs As New System.IO.FileStream(File, IO.FileMode.Open)
+            fs = New System.IO.FileStream(File, IO.FileMode.Open)
             Dim reader As New System.Xml.Serialization.XmlSerializer(Me.GetType)
             Dim retval As settings = CType(reader.Deserialize(fs), settings)
             fs.Close()
             Return retval
         Catch
+            If fs IsNot Nothing Then fs.Close()
             MessageBox.Show("File Not Valid!", "error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try

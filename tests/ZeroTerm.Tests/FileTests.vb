@@ -91,6 +91,8 @@ Public Class FileTests
         frm.mnuLoadSettings.PerformClick()
         Assert.True(seen())
         Assert.Equal({"HEX", "odd"}, {frm.ssMode.Text, frm.ssParity.Text})
+        ' The file is closed again, so it can be overwritten.
+        IO.File.WriteAllText("bad.zt", "")
 
         ' The Open dialog lets only existing files through, so a file that is gone by the time it
         ' loads is given straight to LoadSettings. Its COM port step then warns of the current port.

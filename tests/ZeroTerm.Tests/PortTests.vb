@@ -95,4 +95,20 @@ Public Class PortTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub SingleRxErrorWithDisconnectOffShowsOnceAndReceivingGoesOn()
+        Dim folder As String = EnterNewFolder()
+        Call New settings With {.DisconnectOnRXError = False}.Save("last.zt")
+        Dim frm As frmMain = StartForm(folder)
+        Connect(frm)
+        ' One failed read, as the receive loop records it.
+        GetType(frmMain).GetField("rxError", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, True)
+        TypeText(frm.rtfTerminal, "ok")
+        Expect(frm, "ok")
+        Assert.Equal(frm.rtfTerminal.Text.IndexOf("RX ERROR!"), frm.rtfTerminal.Text.LastIndexOf("RX ERROR!"))
+        Assert.Contains("RX ERROR!", frm.rtfTerminal.Text)
+        Assert.True(frm.SerialPort.IsOpen)
+        frm.Close()
+    End Sub
+
 End Class

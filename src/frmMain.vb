@@ -132,7 +132,7 @@ Public Class frmMain
         e.Handled = True
     End Sub
 
-    Private Sub rtbTerminal_LinkClicked(sender As Object, e As LinkClickedEventArgs) Handles rtfTerminal.LinkClicked
+    Private Sub rtfTerminal_LinkClicked(sender As Object, e As LinkClickedEventArgs) Handles rtfTerminal.LinkClicked
         ' only web and mail links are opened
         Dim target As Uri = Nothing
         If Not Uri.TryCreate(e.LinkText, UriKind.Absolute, target) Then
@@ -287,11 +287,11 @@ Public Class frmMain
             ' VB array bounds are inclusive, so this holds toRead + 1 bytes. The extra slot stays
             ' 0 and the zero test below skips it. With nothing waiting, toRead is 0 and the single
             ' zero slot is skipped too.
-            Dim str As Byte() = New Byte(toRead) {}
+            Dim received As Byte() = New Byte(toRead) {}
             Dim new_data As Boolean = False
 
             Try
-                SerialPort.Read(str, 0, toRead)
+                SerialPort.Read(received, 0, toRead)
             Catch Tout As TimeoutException
                 rxError = True
             Catch ex As Exception
@@ -300,35 +300,35 @@ Public Class frmMain
 
             If rxError <> True Then
 
-                If str.Length > 0 Then
+                If received.Length > 0 Then
 
-                    For i = 0 To str.Length - 1
+                    For i = 0 To received.Length - 1
                         ' Zero bytes are never shown or counted for wrapping, in any mode.
-                        If str(i) > 0 Then
+                        If received(i) > 0 Then
                             new_data = True
 
                             Select Case MySettings.visualization
                                 Case "HEX"
 
-                                    StringAppend &= Byte2HEX(str(i))
+                                    StringAppend &= Byte2HEX(received(i))
 
                                 Case "DEC"
 
                                     ' Example: byte 7 shows as "007" followed by the spacer.
-                                    StringAppend &= str(i).ToString("D3") & MySettings.HexDecSpacer
+                                    StringAppend &= received(i).ToString("D3") & MySettings.HexDecSpacer
                                 Case Else ' default (ASCII)
                                     ' Example: byte 13 shows as "{{13}}" followed by the CR
                                     ' itself, so line breaks still happen; byte 9 shows only as
                                     ' "{{9}}".
-                                    If MySettings.ShowNonPrintable = True And str(i) < 32 Then
-                                        StringAppend &= "{{" & str(i) & "}}"
+                                    If MySettings.ShowNonPrintable = True And received(i) < 32 Then
+                                        StringAppend &= "{{" & received(i) & "}}"
 
-                                        If str(i) = 10 Or str(i) = 13 Then
-                                            StringAppend &= Chr(str(i))
+                                        If received(i) = 10 Or received(i) = 13 Then
+                                            StringAppend &= Chr(received(i))
                                         End If
 
                                     Else
-                                        StringAppend &= Chr(str(i))
+                                        StringAppend &= Chr(received(i))
                                     End If
 
                             End Select
@@ -1084,13 +1084,13 @@ Public Class frmMain
     ''' low nibble 15 as "F", so the result is "AF" followed by the spacer.
     ''' </summary>
     Private Function Byte2HEX(B As Byte) As String
-        Dim Toppo, lowPo As Byte
+        Dim highNibble, lowNibble As Byte
         Dim B2H As String = ""
-        Toppo = (B And &HF0) >> 4
-        If Toppo > 9 Then B2H = Chr(65 + Toppo - 10) Else B2H = Toppo.ToString
+        highNibble = (B And &HF0) >> 4
+        If highNibble > 9 Then B2H = Chr(65 + highNibble - 10) Else B2H = highNibble.ToString
 
-        lowPo = B And &HF
-        If lowPo > 9 Then B2H = B2H & Chr(65 + lowPo - 10) Else B2H = B2H & lowPo.ToString
+        lowNibble = B And &HF
+        If lowNibble > 9 Then B2H = B2H & Chr(65 + lowNibble - 10) Else B2H = B2H & lowNibble.ToString
         B2H = B2H & MySettings.HexDecSpacer
         Return B2H
     End Function

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The file, settings, clipboard and link jobs.
+''' Links, copying, saving the terminal, and saving and loading settings.
 ''' </summary>
 Public Class FileTests
 

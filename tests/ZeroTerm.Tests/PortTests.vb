@@ -1,7 +1,7 @@
 Imports System.IO.Ports
 
 ''' <summary>
-''' The port jobs: the port list, COM Settings, connecting and disconnecting on the stand-in port.
+''' The port list, COM Settings, connecting and disconnecting on the stand-in port.
 ''' </summary>
 Public Class PortTests
 

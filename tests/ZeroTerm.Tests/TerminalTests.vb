@@ -1,5 +1,5 @@
 ''' <summary>
-''' The terminal jobs on the stand-in loopback port: receive views, wrap, typing and echo, packets
+''' The terminal on the stand-in loopback port: receive views, wrap, typing and echo, packets
 ''' and purge. Every byte sent comes back and shows as received.
 ''' </summary>
 Public Class TerminalTests

@@ -14,7 +14,7 @@ Public Class frmMain
     ''' </summary>
     Public StringAppend As String = ""
     Private rxError As Boolean = False
-    Private MySettings As New settings  'mySettings from settings.vb
+    Private MySettings As New settings  'settings from globals.vb
     Private ScrollDisable As Boolean = False
     Private JustChangedVisualizazion As Boolean = False
     ''' <summary>
@@ -215,9 +215,9 @@ Public Class frmMain
         SerialPort.RtsEnable = False
         SerialPort.DtrEnable = False
         SerialPort.Handshake = MySettings.handshake 'None
-        ' -1 is SerialPort.InfiniteTimeout: reads and writes wait without limit.
-        SerialPort.ReadTimeout = -1
-        SerialPort.WriteTimeout = -1
+        ' Reads and writes wait without limit.
+        SerialPort.ReadTimeout = SerialPort.InfiniteTimeout
+        SerialPort.WriteTimeout = SerialPort.InfiniteTimeout
         SerialPort.ReadBufferSize = 4096
         SerialPort.WriteBufferSize = 2048
         ' Mono does not implement ReceivedBytesThreshold; the receive loop polls BytesToRead anyway.
@@ -473,8 +473,7 @@ Public Class frmMain
         ' Typed characters are only sent. They appear in the terminal only through echo.
         e.Handled = True
 
-        Dim TX_data As Byte = Asc(e.KeyChar)
-        TransmitPressedChar(TX_data)
+        TransmitPressedChar(Asc(e.KeyChar))
 
 
     End Sub
@@ -793,9 +792,8 @@ Public Class frmMain
             btnModeAscii.BackColor = Color.Lime
             btnModeHex.BackColor = Color.Transparent
             btnModeDec.BackColor = Color.Transparent
-            Dim str1 = vbNewLine & "[ASCII visualization]" & vbNewLine
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalSystemColor)
-            rtfTerminal.AppendText(str1)
+            rtfTerminal.AppendText(vbNewLine & "[ASCII visualization]" & vbNewLine)
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalForeColor)
             ssMode.Text = "ASC"
             MySettings.visualization = "ASC"
@@ -830,9 +828,8 @@ Public Class frmMain
             btnModeHex.BackColor = Color.Lime
             btnModeAscii.BackColor = Color.Transparent
             btnModeDec.BackColor = Color.Transparent
-            Dim str2 = vbNewLine & "[HEX visualization]" & vbNewLine
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalSystemColor)
-            rtfTerminal.AppendText(str2)
+            rtfTerminal.AppendText(vbNewLine & "[HEX visualization]" & vbNewLine)
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalForeColor)
             ssMode.Text = "HEX"
             MySettings.visualization = "HEX"
@@ -848,9 +845,8 @@ Public Class frmMain
             btnModeDec.BackColor = Color.Lime
             btnModeAscii.BackColor = Color.Transparent
             btnModeHex.BackColor = Color.Transparent
-            Dim str1 = vbNewLine & "[DECIMAL visualization]" & vbNewLine
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalSystemColor)
-            rtfTerminal.AppendText(str1)
+            rtfTerminal.AppendText(vbNewLine & "[DECIMAL visualization]" & vbNewLine)
             rtfTerminal.SelectionColor = Color.FromArgb(MySettings.TerminalForeColor)
             ssMode.Text = "DEC"
             MySettings.visualization = "DEC"

@@ -16,10 +16,10 @@ Public Class settings
     Public stopbits As System.IO.Ports.StopBits = IO.Ports.StopBits.One
     Public handshake As System.IO.Ports.Handshake = IO.Ports.Handshake.None
     ''' <summary>
-    ''' -1 is SerialPort.InfiniteTimeout, so reads and writes wait without limit.
+    ''' Reads and writes wait without limit.
     ''' </summary>
-    Public readtimeout As Integer = -1
-    Public writetimeout As Integer = -1
+    Public readtimeout As Integer = IO.Ports.SerialPort.InfiniteTimeout
+    Public writetimeout As Integer = IO.Ports.SerialPort.InfiniteTimeout
     Public readbuffersize As Integer = 4096
     Public writebuffersize As Integer = 2048
 
